@@ -10,7 +10,7 @@ Public Class Constant
     ''' The trailing slash is required because every URL below is built by appending a bare file or
     ''' folder name.
     ''' </summary>
-    Public Shared ReadOnly HOST = "https://monitor-server.example/emonitor/"
+    Public Shared ReadOnly HOST = If(Environment.GetEnvironmentVariable("EMONITOR_HOST"), "https://monitor-server.example/emonitor/")
     Public Shared ReadOnly MODELS_DIR = HOST + "models/"
     Public Shared ReadOnly APP = HOST + "app/"
     Public Shared ReadOnly READ_TABLE_URL = APP + "read-table.php"
@@ -32,8 +32,8 @@ Public Class Constant
 
     Public Shared ReadOnly SECURITY_KEY = "YOUR_SECURITY_KEY"
 
-    Public Shared ReadOnly HOST_NET = "https://www.google.com/"
-    Public Shared ReadOnly MQTT_HOST = "broker.hivemq.com"
+    Public Shared ReadOnly HOST_NET = If(Environment.GetEnvironmentVariable("EMONITOR_HOST_NET"), "https://www.google.com/")
+    Public Shared ReadOnly MQTT_HOST = If(Environment.GetEnvironmentVariable("EMONITOR_MQTT_HOST"), "broker.hivemq.com")
     Public Shared ReadOnly MQTT_PORT = 1883
     Public Shared ReadOnly MQTT_USERNAME = ""
     Public Shared ReadOnly MQTT_PASSWORD = ""
