@@ -18,7 +18,7 @@ Imports MQTTnet.Client.Subscribing
 
 Namespace MQTTnet.Client
     Public Class MqttClient
-        Private tcp As TcpClient, r As Stream, ping As Timer, ended, lastId As Integer
+        Private tcp As TcpClient, r As Stream, ping As Timer, ended, lastId As Integer, leaving As Boolean
         Private ReadOnly q As New BlockingCollection(Of Action)
         Private ReadOnly subs As New ConcurrentDictionary(Of Integer, TaskCompletionSource(Of MqttClientSubscribeResult))
         Private onMsg As MqttApplicationMessageReceivedHandler
@@ -86,7 +86,8 @@ Namespace MQTTnet.Client
                               End If
                           Loop
                       Catch ex As Exception
-                          Close(MqttClientDisconnectReason.UnspecifiedError)
+                          ' The broker closes the socket after a DISCONNECT that was asked for.
+                          Close(If(leaving, MqttClientDisconnectReason.NormalDisconnection, MqttClientDisconnectReason.UnspecifiedError))
                           t.TrySetException(ex)
                       End Try
                   End Sub)
@@ -94,6 +95,7 @@ Namespace MQTTnet.Client
         End Function
 
         Public Async Function DisconnectAsync() As Task
+            leaving = True
             Try
                 Send(&HE0, New List(Of Byte))
             Finally
