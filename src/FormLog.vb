@@ -200,7 +200,7 @@ Public Class FormLog
                 End If
                 Id += 1
             Next
-            If newDataRow.Count = value.Count Then DataT.Rows.Add(newDataRow.ToArray())
+            If newDataRow.Count = value.Count + 1 Then DataT.Rows.Add(newDataRow.ToArray())
         End If
     End Sub
 
