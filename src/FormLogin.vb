@@ -144,7 +144,7 @@ Public Class FormLogin
 
     Private Sub SetError(ByVal [text] As String)
 
-        If LabelError.InvokeRequired Then
+        If Me.InvokeRequired Then
             Dim d As InvokeWithString = New InvokeWithString(AddressOf SetError)
             Me.Invoke(d, New Object() {[text]})
         Else
@@ -209,6 +209,7 @@ Public Class FormLogin
         Console.WriteLine("Save user_id: {0}", FormMain2.USER_ID)
         My.Settings.user_id = FormMain2.USER_ID
         My.Settings.Save()
+        CloseMQTT()
 
     End Sub
 
