@@ -315,7 +315,7 @@ Public Class FormElectricityConsumption
     ''' -1 shows a marquee, -2 hides the bar, and 0 or more shows that value as continuous progress.
     ''' </summary>
     Private Sub SetProgress(pg As Int32)
-        If PgBar.InvokeRequired Then
+        If Me.InvokeRequired Then
             Dim updateText As New InvokeWithInterger(AddressOf SetProgress)
             Me.Invoke(updateText, pg)
         Else
