@@ -1,0 +1,102 @@
+Imports System.Threading
+
+Public Class LoginTests
+    Inherits ProgramTest
+
+    <Fact>
+    Public Sub Start_OpensTheLoginWindowWithAQrCodeOfTheLoginTopic()
+        Dim home = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())
+        Dim info As New ProcessStartInfo("mono", "ElectMonitoring.exe") With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False, .RedirectStandardOutput = True}
+        IO.Directory.CreateDirectory(home)
+        info.EnvironmentVariables("HOME") = home
+        Dim printed As New Text.StringBuilder()
+        Using program = Process.Start(info)
+            AddHandler program.OutputDataReceived, Sub(s, e)
+                                                       SyncLock printed
+                                                           printed.AppendLine(e.Data)
+                                                       End SyncLock
+                                                   End Sub
+            program.BeginOutputReadLine()
+            Try
+                Dim until = Date.Now.AddSeconds(30)
+                While Not printed.ToString().Contains("MQTT0 is subscribed.") AndAlso Date.Now < until
+                    Thread.Sleep(200)
+                End While
+                Dim topic = Text.RegularExpressions.Regex.Match(printed.ToString(), "MQTT topic for login: (\S+)").Groups(1).Value
+                Assert.StartsWith("YOUR_SECURITY_KEY/login/", topic)
+                Assert.Equal("Elect Monitoring V1.0.0.0 | Login", Run("xdotool", "search --name Login getwindowname").Trim())
+                Dim shot = IO.Path.Combine(home, "shot.png")
+                Run("import", $"-window root {shot}")
+                Assert.Equal("QR-Code:" & topic, Run("zbarimg", $"-q {shot}").Trim())
+            Finally
+                program.Kill()
+                program.WaitForExit()
+                IO.Directory.Delete(home, True)
+            End Try
+        End Using
+    End Sub
+
+    Private Shared Function Run(file As String, args As String) As String
+        Using p = Process.Start(New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim text = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub QrLogin_AUserIdOnTheTopicOpensTheOverview_OtherTextIsIgnored()
+        Dim topic As String = Nothing
+        Dim login = ShowLogin(topic)
+        Publish(topic, "not a user")
+        Thread.Sleep(1000)
+        Assert.Null(OpenForm(Of FormMain2)())
+        Assert.True(OnUi(Function() login.Visible))
+
+        Dim start = Mark()
+        Publish(topic, "2")
+        WaitLog(start, "End...")
+        Assert.Equal(2, FormMain2.USER_ID)
+        Assert.False(OnUi(Function() login.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub LoginWithoutBroker_ShowsTheErrorAndRefreshTriesAgain()
+        StopBroker()
+        Try
+            Settings.user_id = 0
+            Dim login = OnUi(Function()
+                                 Dim f As New FormLogin()
+                                 f.Show()
+                                 Return f
+                             End Function)
+            WaitFor(Function() login.GbError.Visible AndAlso login.LabelError.Text = "MQTT connection error!", "connection error")
+            Assert.True(MessageSeen("Failed to connect MQTT server!"))
+            Assert.False(OnUi(Function() login.PicQR.Visible))
+        Finally
+            StartBroker()
+        End Try
+        Dim login2 = OpenForm(Of FormLogin)()
+        Dim start = Mark()
+        OnUi(Sub() login2.BtnRefresh.PerformClick())
+        WaitLog(start, "MQTT0 is subscribed.")
+        Assert.True(OnUi(Function() login2.PicQR.Visible AndAlso Not login2.GbError.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub RememberedLogin_ClosingSavesTheUserAndTheNextStartOpensTheOverview()
+        Dim topic As String = Nothing
+        ShowLogin(topic)
+        Dim start = Mark()
+        Publish(topic, "1")
+        WaitLog(start, "End...")
+        OnUi(Sub() OpenForm(Of FormMain2)().Close())
+        WaitFor(Function() OpenForm(Of FormLogin)() Is Nothing, "login window closed")
+        Settings.Reload()
+        Assert.Equal(1, Settings.user_id)
+
+        Dim main = LoginAs(Settings.user_id)
+        Assert.Equal(1, FormMain2.USER_ID)
+        Assert.Null(OnUi(Function() OpenForm(Of FormLogin)().PicQR.Image))
+    End Sub
+End Class
