@@ -95,7 +95,7 @@ Public Class LoginTests
         Settings.Reload()
         Assert.Equal(1, Settings.user_id)
 
-        Dim main = LoginAs(Settings.user_id)
+        LoginAs(Settings.user_id)
         Assert.Equal(1, FormMain2.USER_ID)
         Assert.Null(OnUi(Function() OpenForm(Of FormLogin)().PicQR.Image))
     End Sub
