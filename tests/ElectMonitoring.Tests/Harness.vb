@@ -73,8 +73,11 @@ Public Module Harness
         StopProcess(Broker)
     End Sub
 
-    Private Function StartProcess(file As String, args As String) As Process
+    ''' <summary>Starts a program beside the tests, its output going to Output; a home folder
+    ''' keeps its own settings apart.</summary>
+    Public Function StartProcess(file As String, args As String, Optional home As String = Nothing) As Process
         Dim info As New ProcessStartInfo(file, args) With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        If home IsNot Nothing Then info.EnvironmentVariables("HOME") = home
         Dim p = Process.Start(info)
         AddHandler p.OutputDataReceived, Sub(s, e) Output.WriteLine(e.Data)
         AddHandler p.ErrorDataReceived, Sub(s, e) Output.WriteLine(e.Data)
@@ -83,7 +86,7 @@ Public Module Harness
         Return p
     End Function
 
-    Private Sub StopProcess(p As Process)
+    Public Sub StopProcess(p As Process)
         If Not p.HasExited Then p.Kill()
         p.WaitForExit()
     End Sub

@@ -58,8 +58,13 @@ Public Module Kit
                              Return f
                          End Function)
         WaitLog(start, "MQTT0 is subscribed.")
-        topic = Text.RegularExpressions.Regex.Match(LogSince(start), "MQTT topic for login: (\S+)").Groups(1).Value
+        topic = PrintedTopic(start)
         Return login
+    End Function
+
+    ''' <summary>The login topic printed after the mark.</summary>
+    Public Function PrintedTopic(start As Integer) As String
+        Return Text.RegularExpressions.Regex.Match(LogSince(start), "MQTT topic for login: (\S+)").Groups(1).Value
     End Function
 
     ''' <summary>Starts the program with a remembered user and waits until the overview has read

@@ -6,34 +6,21 @@ Public Class LoginTests
     <Fact>
     Public Sub Start_OpensTheLoginWindowWithAQrCodeOfTheLoginTopic()
         Dim home = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())
-        Dim info As New ProcessStartInfo("mono", "ElectMonitoring.exe") With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False, .RedirectStandardOutput = True}
         IO.Directory.CreateDirectory(home)
-        info.EnvironmentVariables("HOME") = home
-        Dim printed As New Text.StringBuilder()
-        Using program = Process.Start(info)
-            AddHandler program.OutputDataReceived, Sub(s, e)
-                                                       SyncLock printed
-                                                           printed.AppendLine(e.Data)
-                                                       End SyncLock
-                                                   End Sub
-            program.BeginOutputReadLine()
-            Try
-                Dim until = Date.Now.AddSeconds(30)
-                While Not printed.ToString().Contains("MQTT0 is subscribed.") AndAlso Date.Now < until
-                    Thread.Sleep(200)
-                End While
-                Dim topic = Text.RegularExpressions.Regex.Match(printed.ToString(), "MQTT topic for login: (\S+)").Groups(1).Value
-                Assert.StartsWith("YOUR_SECURITY_KEY/login/", topic)
-                Assert.Equal("Elect Monitoring V1.0.0.0 | Login", Run("xdotool", "search --name Login getwindowname").Trim())
-                Dim shot = IO.Path.Combine(home, "shot.png")
-                Run("import", $"-window root {shot}")
-                Assert.Equal("QR-Code:" & topic, Run("zbarimg", $"-q {shot}").Trim())
-            Finally
-                program.Kill()
-                program.WaitForExit()
-                IO.Directory.Delete(home, True)
-            End Try
-        End Using
+        Dim start = Mark()
+        Dim program = StartProcess("mono", "ElectMonitoring.exe", home)
+        Try
+            WaitLog(start, "MQTT0 is subscribed.")
+            Dim topic = PrintedTopic(start)
+            Assert.StartsWith("YOUR_SECURITY_KEY/login/", topic)
+            Assert.Equal("Elect Monitoring V1.0.0.0 | Login", Run("xdotool", "search --name Login getwindowname").Trim())
+            Dim shot = IO.Path.Combine(home, "shot.png")
+            Run("import", $"-window root {shot}")
+            Assert.Equal("QR-Code:" & topic, Run("zbarimg", $"-q {shot}").Trim())
+        Finally
+            StopProcess(program)
+            IO.Directory.Delete(home, True)
+        End Try
     End Sub
 
     Private Shared Function Run(file As String, args As String) As String
