@@ -76,9 +76,11 @@ Public Class FormMain2
         Else
             Static LastMode As Boolean = False
             Static LastOnline As Integer = -1
-            If LastOnline <> online Then
+            Static LastTotal As Integer = -1
+            If LastOnline <> online OrElse LastTotal <> FlowLayMain.Controls.Count Then
                 LabelStatus.Text = $"Total={FlowLayMain.Controls.Count}: Online={online}: {If(online < 0, "MQTT disconnected", "MQTT connected")}"
                 LastOnline = online
+                LastTotal = FlowLayMain.Controls.Count
             End If
             Dim mode = (online < 0)
             If LastMode <> mode Then

@@ -17,11 +17,13 @@ Public Class OverviewTests
         Assert.Equal({"Main panel", "Workshop"}, OnUi(Function() Cards(main).Select(Function(c) c.LabelName.Text).ToArray()))
         Assert.All(OnUi(Function() Cards(main).Select(Function(c) Cell(c, 0, 0)).ToArray()), Sub(t) Assert.Equal("Loading...", t))
         Assert.Equal(4, OnUi(Function() Cards(main)(0).DataGridStatus.Rows.Count))
+        Assert.Equal("Total=2: Online=0: MQTT connected", OnUi(Function() main.LabelStatus.Text))
 
         OnUi(Sub() main.ToolStripCbModel.SelectedIndex = 1)
         Assert.Equal({"HT-001"}, OnUi(Function() Cards(main).Select(Function(c) c.LabelID.Text).ToArray()))
         Assert.Equal("Loading...", OnUi(Function() Cell(Cards(main)(0), 0, 0)))
         Assert.EndsWith("| Overview | Humidity and Temperature", OnUi(Function() main.Text))
+        Assert.StartsWith("Total=1: ", OnUi(Function() main.LabelStatus.Text))
     End Sub
 
     <Fact>
@@ -48,6 +50,7 @@ Public Class OverviewTests
             OnUi(Sub() main.ReloadToolStripMenuItem.PerformClick())
             WaitLog(start, "End...")
             WaitFor(Function() Cards(main).Count = 3, "a third PM3P card")
+            Assert.StartsWith("Total=3: ", OnUi(Function() main.LabelStatus.Text))
             Assert.Equal({"PM3P", "HT2"}, OnUi(Function() main.ToolStripCbModel.Items.Cast(Of String)().ToArray()))
         Finally
             Query("DELETE FROM user_device WHERE id = 9")
