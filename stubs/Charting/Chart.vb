@@ -56,7 +56,15 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             If cols Then y0 = Math.Min(y0, 0) : y1 = Math.Max(y1, 0)
             If x1 = x0 Then x0 -= 1 : x1 += 1
             If y1 = y0 Then y0 -= 1 : y1 += 1
-            Dim slot = (x1 - x0) / Math.Max(n - 1, 1)
+            ' A column's slot is the smallest gap between neighbouring X values of a series.
+            Dim gap = Double.MaxValue
+            For Each s In Series
+                Dim xs = s.Points.Select(Function(p) p.XValue).OrderBy(Function(x) x).ToList()
+                For i = 1 To xs.Count - 1
+                    If xs(i) > xs(i - 1) Then gap = Math.Min(gap, xs(i) - xs(i - 1))
+                Next
+            Next
+            Dim slot = If(gap < Double.MaxValue, gap, (x1 - x0) / Math.Max(n - 1, 1))
             If cols Then x0 -= slot / 2 : x1 += slot / 2
             Dim px = Function(x As Double) CSng(r.Left + (x - x0) / (x1 - x0) * r.Width)
             Dim py = Function(y As Double) CSng(r.Bottom - (y - y0) / (y1 - y0) * r.Height)
