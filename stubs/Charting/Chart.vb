@@ -42,8 +42,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End If
 
             ' Value range over all series; columns also include 0 and get half a slot each side.
+            ' A column's slot is the smallest gap between neighbouring X values of a series.
             Dim x0 = Double.MaxValue, x1 = Double.MinValue, y0 = Double.MaxValue, y1 = Double.MinValue
-            Dim n = 1, cols = False
+            Dim n = 1, cols = False, gap = Double.MaxValue
             For Each s In Series
                 If s.ChartType = SeriesChartType.Column Then cols = True
                 n = Math.Max(n, s.Points.Count)
@@ -51,19 +52,15 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     x0 = Math.Min(x0, p.XValue) : x1 = Math.Max(x1, p.XValue)
                     y0 = Math.Min(y0, p.YValues(0)) : y1 = Math.Max(y1, p.YValues(0))
                 Next
-            Next
-            If x0 > x1 Then x0 = 0 : x1 = 1 : y0 = 0 : y1 = 1
-            If cols Then y0 = Math.Min(y0, 0) : y1 = Math.Max(y1, 0)
-            If x1 = x0 Then x0 -= 1 : x1 += 1
-            If y1 = y0 Then y0 -= 1 : y1 += 1
-            ' A column's slot is the smallest gap between neighbouring X values of a series.
-            Dim gap = Double.MaxValue
-            For Each s In Series
                 Dim xs = s.Points.Select(Function(p) p.XValue).OrderBy(Function(x) x).ToList()
                 For i = 1 To xs.Count - 1
                     If xs(i) > xs(i - 1) Then gap = Math.Min(gap, xs(i) - xs(i - 1))
                 Next
             Next
+            If x0 > x1 Then x0 = 0 : x1 = 1 : y0 = 0 : y1 = 1
+            If cols Then y0 = Math.Min(y0, 0) : y1 = Math.Max(y1, 0)
+            If x1 = x0 Then x0 -= 1 : x1 += 1
+            If y1 = y0 Then y0 -= 1 : y1 += 1
             Dim slot = If(gap < Double.MaxValue, gap, (x1 - x0) / Math.Max(n - 1, 1))
             If cols Then x0 -= slot / 2 : x1 += slot / 2
             Dim px = Function(x As Double) CSng(r.Left + (x - x0) / (x1 - x0) * r.Width)
