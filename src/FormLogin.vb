@@ -117,7 +117,7 @@ Public Class FormLogin
     End Sub
 
     Private Async Function MQTT_Subscribe(tp As String) As Task(Of MqttClientSubscribeResultCode)
-        Dim mSubscribeResult As MqttClientSubscribeResult = Await MQTT.SubscribeAsync(tp)
+        Dim mSubscribeResult As MqttClientSubscribeResult = Await MQTT.SubscribeAsync(tp).ConfigureAwait(False)
         Return mSubscribeResult.Items(0).ResultCode
     End Function
 
@@ -148,7 +148,7 @@ Public Class FormLogin
             Dim d As InvokeWithString = New InvokeWithString(AddressOf SetError)
             Me.Invoke(d, New Object() {[text]})
         Else
-            PicQR.Visible = False
+            PicQR.Visible = String.IsNullOrEmpty([text])
             GbError.Visible = Not String.IsNullOrEmpty([text])
             If GbError.Visible Then LabelError.Text = [text]
         End If

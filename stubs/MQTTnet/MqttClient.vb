@@ -1,8 +1,8 @@
 ' Stand-in for the MQTTnet 3 client (MQTTnet.Client.MqttClient) used by FormLogin and FormMain2:
 ' MQTT 3.1.1 over TCP (CONNECT/CONNACK, SUBSCRIBE/SUBACK, PUBLISH at QoS 0 both ways, PINGREQ, DISCONNECT).
 ' One background thread reads the socket, another runs the handlers in order, so a handler may block
-' on SubscribeAsync(...).Result or Control.Invoke. The Async methods do their work before they return
-' (SubscribeAsync waits for the SUBACK), so Await on them never needs the caller's thread back.
+' on SubscribeAsync(...).Result or Control.Invoke. SubscribeAsync ends when the SUBACK arrives, on the
+' reading thread; the other Async methods do their work before they return.
 ' A failed connect or a lost connection calls the disconnected handler with Reason 128, DisconnectAsync with 0.
 #Disable Warning BC42356 ' Async Function without Await: on purpose, see above
 Imports System.Collections.Concurrent
@@ -115,7 +115,7 @@ Namespace MQTTnet.Client
             Next
             subs(id) = t
             Send(&H82, b)
-            Return t.Task.Result
+            Return Await t.Task.ConfigureAwait(False)
         End Function
 
         Public Async Function PublishAsync(topic As String, payload As String) As Task

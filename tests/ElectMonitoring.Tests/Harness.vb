@@ -124,13 +124,20 @@ Public Module Harness
         watcher.Start()
     End Sub
 
-    ''' <summary>Runs f on the UI thread and returns its result.</summary>
+    ''' <summary>Runs f on the UI thread and returns its result; fails, and does not hang, when the
+    ''' UI thread is stuck.</summary>
     Public Function OnUi(Of T)(f As Func(Of T)) As T
-        Return CType(Marshal.Invoke(f), T)
+        If Not Marshal.InvokeRequired Then Return f()
+        Dim pending = Marshal.BeginInvoke(f)
+        If Not pending.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("the UI thread does not answer")
+        Return CType(Marshal.EndInvoke(pending), T)
     End Function
 
     Public Sub OnUi(a As Action)
-        Marshal.Invoke(a)
+        OnUi(Function()
+                 a()
+                 Return True
+             End Function)
     End Sub
 
     ''' <summary>Runs the action on the UI thread without waiting, for one that opens a modal window.</summary>

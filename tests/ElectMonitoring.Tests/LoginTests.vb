@@ -70,6 +70,59 @@ Public Class LoginTests
         Assert.True(OnUi(Function() login2.PicQR.Visible AndAlso Not login2.GbError.Visible))
     End Sub
 
+    ''' <summary>A broker that refuses the first subscription and grants the next ones.</summary>
+    Private Shared Sub RefusingBroker(listener As Net.Sockets.TcpListener)
+        Using c = listener.AcceptTcpClient(), s = c.GetStream()
+            Dim code As Byte = &H80
+            Do
+                Dim h = s.ReadByte(), n = 0, m = 1, b As Integer
+                If h < 0 Then Return
+                Do
+                    b = s.ReadByte() : n += (b And 127) * m : m *= 128
+                Loop While b > 127
+                Dim p(n - 1) As Byte, got = 0
+                While got < n
+                    got += s.Read(p, got, n - got)
+                End While
+                If h = &H10 Then s.Write(New Byte() {&H20, 2, 0, 0}, 0, 4)
+                If h = &H82 Then
+                    s.Write(New Byte() {&H90, 3, p(0), p(1), code}, 0, 5)
+                    code = 0
+                End If
+            Loop
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubscribeRefused_ShowsTheErrorAndRefreshSubscribesAgainWithTheQrShown()
+        StopBroker()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 1883)
+        listener.Start()
+        Try
+            Call New Thread(Sub() RefusingBroker(listener)) With {.IsBackground = True}.Start()
+            Settings.user_id = 0
+            Dim login = OnUi(Function()
+                                 Dim f As New FormLogin()
+                                 f.Show()
+                                 Return f
+                             End Function)
+            WaitFor(Function() login.GbError.Visible, "subscribe error")
+            Assert.StartsWith("MQTT subscribe error!", OnUi(Function() login.LabelError.Text))
+            Dim start = Mark()
+            Post(Sub() login.BtnRefresh.PerformClick())
+            ' Waits off the UI thread, which a subscription that waits for it would hold.
+            For i = 1 To 100
+                If LogSince(start).Contains("MQTT0 is subscribed.") Then Exit For
+                Thread.Sleep(100)
+            Next
+            Assert.Contains("MQTT0 is subscribed.", LogSince(start))
+            Assert.True(OnUi(Function() login.PicQR.Visible AndAlso Not login.GbError.Visible))
+        Finally
+            listener.Stop()
+            StartBroker()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RememberedLogin_ClosingSavesTheUserAndTheNextStartOpensTheOverview()
         Dim topic As String = Nothing
