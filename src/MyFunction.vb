@@ -61,8 +61,9 @@ Module MyFunction
         Dim pw_aw_ratio As Double = pw / cw
         Console.WriteLine("pw/aw = {0}", pw_aw_ratio)
         ' A remainder of at least 0.8 of a slot adds one more item, and each item shrinks to fit.
+        ' A parent narrower than one slot still holds one item, shrunk to its width.
         ' For example, PW_MAX 480 and cw 110 give n 4, remainder 40 and width 110.
-        If (pw_aw_ratio >= 0.8) Then n += 1
+        If (pw_aw_ratio >= 0.8) OrElse n = 0 Then n += 1
         Dim nw As Double = (PW_MAX / n) - cw_margin
         Console.WriteLine("PW_MAX={0}, cw={1}, pw={2}, n={3}, new_width={4}", PW_MAX, cw, pw, n, nw)
 

@@ -8,6 +8,7 @@ Public Class RuleTests
     ' FormMain2 lays out cards of 420 wide with a margin of 8 in a panel less 20 for its scroll bar.
     <Theory>
     <InlineData(10, 420)>   ' too narrow to compute: the default width
+    <InlineData(300, 272)>  ' narrower than one card: one card shrunk to the width
     <InlineData(500, 472)>  ' one card stretched over the width
     <InlineData(798, 381)>  ' a remainder of 0.8 of a card or more makes room for one more
     <InlineData(876, 420)>  ' an exact fit of two
