@@ -87,7 +87,7 @@ Public Class FormMain2
                 LabelStatus.BackColor = If(mode, Color.Red, Color.RoyalBlue)
                 LastMode = mode
             End If
-            If online < 0 Then
+            If online <= 0 Then
                 For Each dev In Devices
                     dev.online = False
                 Next
