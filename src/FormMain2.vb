@@ -202,6 +202,11 @@ Public Class FormMain2
     End Sub
 
     Private Sub MessageRecieved(e As MQTTnet.MqttApplicationMessageReceivedEventArgs)
+        ' The card and log window lists change on the UI thread, so they are read there too.
+        If Me.InvokeRequired Then
+            Me.Invoke(Sub() MessageRecieved(e))
+            Return
+        End If
         Dim msg As String = System.Text.Encoding.UTF8.GetString(e.ApplicationMessage.Payload)
         Dim topic = e.ApplicationMessage.Topic.Split("/")
         If (topic.Count = 3) AndAlso topic(0).Equals(cModel.name) AndAlso topic(2).Equals("status") Then
