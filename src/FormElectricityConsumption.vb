@@ -289,6 +289,7 @@ Public Class FormElectricityConsumption
                     PgBar.Value = x
                     Try
                         SW.Write(CSVString)
+                CSVString.Length -= 1 ' no comma after the last field
                     Catch ex As Exception
                         Console.WriteLine("ERROR: " + ex.Message)
                         Return
@@ -299,6 +300,8 @@ Public Class FormElectricityConsumption
                 End If
             Next
             SW.Close()
+                        MyFunction.ShowError(ex.Message)
+                        SetProgress(-2)
             SW = Nothing
             CSVString = Nothing
             PgBar.Value = PgBar.Maximum
@@ -306,6 +309,7 @@ Public Class FormElectricityConsumption
             If MyFunction.ShowConfirm("บันทึกไฟล์สำเร็จ: " + SaveFileDialog1.FileName + vbCrLf + vbCrLf + "คุณต้องการเปิดไฟล์หรือไม่?") = MsgBoxResult.Yes Then Process.Start(SaveFileDialog1.FileName)
             PgBar.Value = 0
             SetProgress(-2)
+            If LastRow < 0 Then SW.Write(CSVString) ' no rows: the header alone
         End If
 
     End Sub

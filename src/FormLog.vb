@@ -293,6 +293,7 @@ Public Class FormLog
                     CSVInMemory.Append(rowData & ",")
                 Next
                 CSVInMemory.Append(Environment.NewLine)
+                CSVInMemory.Length -= 1 ' no comma after the last field
                 If (r = totalRows OrElse r Mod 500 = 0) Then
                     PgBar.Value = r
                     Try
@@ -300,6 +301,7 @@ Public Class FormLog
                     Catch ex As Exception
                         Console.WriteLine("ERROR: " + ex.Message)
                         Exit Sub
+                        ShowError(ex.Message)
                     End Try
                     CSVInMemory = Nothing
                     CSVInMemory = New StringBuilder()
@@ -307,6 +309,7 @@ Public Class FormLog
                 End If
             Next
             fileWriter.Close()
+            If totalRows < 0 Then fileWriter.Write(CSVInMemory) ' no rows: the header alone
             fileWriter = Nothing
             CSVInMemory = Nothing
             PgBar.Value = PgBar.Maximum 'Success
