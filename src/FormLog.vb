@@ -62,7 +62,7 @@ Public Class FormLog
 
         Dim Culture = New CultureInfo("en-US") ' for DateTime
 
-        Dim TimeStart As DateTime = Convert.ToDateTime(DateTimePickerStart.Value, Culture)
+        Dim TimeStart As DateTime = Convert.ToDateTime(DateTimePickerStart.Value, Culture).Date
         Dim SqlStart = TimeStart.ToString("yyyy-MM-dd", Culture) & " 00:00:00"
         Dim TimeEnd As DateTime = TimeStart.AddDays(CbDays.SelectedIndex + 1)
         Dim SqlEnd = TimeEnd.ToString("yyyy-MM-dd", Culture) & " 00:00:00"
