@@ -16,6 +16,7 @@ Public Class FormElectricityConsumption
     Private Const D_FORMAT As String = "dd'/'MM'/'yyyy"
     Private Const M_FORMAT As String = "MM'/'yyyy"
     Private Const Y_FORMAT As String = "yyyy"
+    Private LoadCnt As Integer = 0 ' reads started; only the last one fills the tables and charts
 
     Private Sub FormElectricityConsumption_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' MyDevice must be set before the form is shown. Without it, the form closes before any
@@ -66,7 +67,7 @@ Public Class FormElectricityConsumption
     End Sub
 
     Private Sub LoadData()
-        ' Tables and points are cleared before the worker starts, so a reload never appends to old
+        ' Tables and points are cleared before the read starts, so a reload never appends to old
         ' data.
         DailyT.Rows.Clear()
         MonthlyT.Rows.Clear()
@@ -75,10 +76,9 @@ Public Class FormElectricityConsumption
         ChartMonthly.Series(0).Points.Clear()
         ChartYearly.Series(0).Points.Clear()
 
-        ' GetDataAsync runs on a pool thread, so chart and progress updates must go through
-        ' PlotChart and SetProgress, which marshal to the UI thread.
-        Dim worker As New Task(AddressOf GetDataAsync)
-        worker.Start()
+        ' GetDataAsync starts and resumes on the UI thread, so the tables and charts are changed
+        ' there, and a reload that starts meanwhile keeps the older read from filling them.
+        GetDataAsync()
     End Sub
 
     Private Class RawData
@@ -116,6 +116,8 @@ Public Class FormElectricityConsumption
     End Sub
 
     Private Async Sub GetDataAsync()
+        LoadCnt += 1
+        Dim load = LoadCnt
         SetProgress(-1)
         Using client As HttpClient = New HttpClient()
             ' The table name joins the model name and device id with a "_daily" suffix before
@@ -128,94 +130,100 @@ Public Class FormElectricityConsumption
             }
 
             Dim content = New FormUrlEncodedContent(values)
-            Using response As HttpResponseMessage = Await client.PostAsync(Constant.GET_ELECTRICITY_CONSUMPTION_URL, content)
-                Dim responseString = Await response.Content.ReadAsStringAsync()
+            Try
+                Using response As HttpResponseMessage = Await client.PostAsync(Constant.GET_ELECTRICITY_CONSUMPTION_URL, content)
+                    Dim responseString = Await response.Content.ReadAsStringAsync()
 
-                Console.WriteLine("StatusCode: {0}", response.StatusCode)
-                If response.StatusCode = HttpStatusCode.OK Then
-                    Console.WriteLine(responseString)
+                    Console.WriteLine("StatusCode: {0}", response.StatusCode)
+                    If load <> LoadCnt Then Return ' a reload started while this read ran
+                    If response.StatusCode = HttpStatusCode.OK Then
+                        Console.WriteLine(responseString)
 
-                    Dim culture = New CultureInfo("en-US")
-                    Dim DailyPoints As New List(Of DataPoint)
-                    Dim MonthlyPoints As New List(Of DataPoint)
-                    Dim YearlyPoints As New List(Of DataPoint)
-                    Dim Monthly As New RawData
-                    Dim Lastmonth As Integer = -1
-                    Dim Yearly As New RawData
-                    Dim Lastyear As Integer = -1
-                    Dim D As DateTime = DateTime.MinValue
-                    Try
-                        Dim lst As List(Of RawData) = JsonConvert.DeserializeObject(Of List(Of RawData))(responseString)
+                        Dim culture = New CultureInfo("en-US")
+                        Dim DailyPoints As New List(Of DataPoint)
+                        Dim MonthlyPoints As New List(Of DataPoint)
+                        Dim YearlyPoints As New List(Of DataPoint)
+                        Dim Monthly As New RawData
+                        Dim Lastmonth As Integer = -1
+                        Dim Yearly As New RawData
+                        Dim Lastyear As Integer = -1
+                        Dim D As DateTime = DateTime.MinValue
+                        Try
+                            Dim lst As List(Of RawData) = JsonConvert.DeserializeObject(Of List(Of RawData))(responseString)
 
-                        ' The records must arrive sorted by date ascending, because a month or
-                        ' year row is written only when the date moves past it. For example,
-                        ' 31/01/2023 followed by 01/02/2023 writes the "01/2023" row before
-                        ' February starts adding up.
-                        For Each o In lst
-                            Dim d2 = DateTime.ParseExact(o.time, D_FORMAT, culture)
+                            ' The records must arrive sorted by date ascending, because a month or
+                            ' year row is written only when the date moves past it. For example,
+                            ' 31/01/2023 followed by 01/02/2023 writes the "01/2023" row before
+                            ' February starts adding up.
+                            For Each o In lst
+                                Dim d2 = DateTime.ParseExact(o.time, D_FORMAT, culture)
 
-                            Dim r As DataRow = DailyT.NewRow()
-                            r(COLs(0)) = d2.ToString(D_FORMAT)
-                            r(COLs(1)) = o.kwh
-                            r(COLs(2)) = o.kWh_ABC(0)
-                            r(COLs(3)) = o.kWh_ABC(1)
-                            r(COLs(4)) = o.kWh_ABC(2)
-                            Console.WriteLine("{0} = {1}", o.time, o.kwh)
-                            DailyT.Rows.Add(r)
+                                Dim r As DataRow = DailyT.NewRow()
+                                r(COLs(0)) = d2.ToString(D_FORMAT)
+                                r(COLs(1)) = o.kwh
+                                r(COLs(2)) = o.kWh_ABC(0)
+                                r(COLs(3)) = o.kWh_ABC(1)
+                                r(COLs(4)) = o.kWh_ABC(2)
+                                Console.WriteLine("{0} = {1}", o.time, o.kwh)
+                                DailyT.Rows.Add(r)
 
-                            Dim p As New DataPoint()
-                            p.SetValueXY(d2, {o.kwh})
-                            DailyPoints.Add(p)
+                                Dim p As New DataPoint()
+                                p.SetValueXY(d2, {o.kwh})
+                                DailyPoints.Add(p)
 
-                            ' Lastmonth stays at -1 until the first record arrives. Seeding both
-                            ' values here keeps the first record from writing an empty month.
-                            If Lastmonth < 0 Then
+                                ' Lastmonth stays at -1 until the first record arrives. Seeding both
+                                ' values here keeps the first record from writing an empty month.
+                                If Lastmonth < 0 Then
+                                    Lastmonth = d2.Month
+                                    Lastyear = d2.Year
+                                End If
+
+                                If Lastmonth <> d2.Month OrElse Lastyear <> d2.Year Then
+                                    D = New DateTime(Lastyear, Lastmonth, 1)
+                                    AddRowTable(D, Monthly, MonthlyT, MonthlyPoints, M_FORMAT)
+                                    Monthly = New RawData
+                                End If
+                                Monthly.Sum(o)
+
+                                If Lastyear <> d2.Year Then
+                                    ' The row is dated on the first day of the last month seen, but
+                                    ' the "yyyy" format shows only the year in the table. The chart
+                                    ' point still carries that full date.
+                                    D = New DateTime(Lastyear, Lastmonth, 1)
+                                    AddRowTable(D, Yearly, YearlyT, YearlyPoints, Y_FORMAT)
+                                    Yearly = New RawData
+                                End If
+                                Yearly.Sum(o)
+
                                 Lastmonth = d2.Month
                                 Lastyear = d2.Year
-                            End If
+                            Next
 
-                            If Lastmonth <> d2.Month OrElse Lastyear <> d2.Year Then
+                            ' Last data
+                            If lst.Count > 0 Then
                                 D = New DateTime(Lastyear, Lastmonth, 1)
                                 AddRowTable(D, Monthly, MonthlyT, MonthlyPoints, M_FORMAT)
-                                Monthly = New RawData
-                            End If
-                            Monthly.Sum(o)
-
-                            If Lastyear <> d2.Year Then
-                                ' The row is dated on the first day of the last month seen, but
-                                ' the "yyyy" format shows only the year in the table. The chart
-                                ' point still carries that full date.
-                                D = New DateTime(Lastyear, Lastmonth, 1)
                                 AddRowTable(D, Yearly, YearlyT, YearlyPoints, Y_FORMAT)
-                                Yearly = New RawData
                             End If
-                            Yearly.Sum(o)
 
-                            Lastmonth = d2.Month
-                            Lastyear = d2.Year
-                        Next
+                        Catch ex As Exception
+                            Console.WriteLine("Read error: " + ex.Message)
+                            MyFunction.ShowError(ex.Message)
+                        End Try
 
-                        ' Last data
-                        If lst.Count > 0 Then
-                            D = New DateTime(Lastyear, Lastmonth, 1)
-                            AddRowTable(D, Monthly, MonthlyT, MonthlyPoints, M_FORMAT)
-                            AddRowTable(D, Yearly, YearlyT, YearlyPoints, Y_FORMAT)
-                        End If
-
-                    Catch ex As Exception
-                        Console.WriteLine("Read error: " + ex.Message)
-                        MyFunction.ShowError(ex.Message)
-                    End Try
-
-                    ' These calls are outside the Try, so if parsing fails partway, the points
-                    ' gathered before the error are still plotted.
-                    If DailyPoints.Count > 0 Then PlotChart(ChartDaily, DailyPoints)
-                    If MonthlyPoints.Count > 0 Then PlotChart(ChartMonthly, MonthlyPoints)
-                    If YearlyPoints.Count > 0 Then PlotChart(ChartYearly, YearlyPoints)
-                Else
-                    MyFunction.ShowError("Failed to read a data because the system has " + response.StatusCode.ToString())
-                End If
-            End Using
+                        ' These calls are outside the Try, so if parsing fails partway, the points
+                        ' gathered before the error are still plotted.
+                        If DailyPoints.Count > 0 Then PlotChart(ChartDaily, DailyPoints)
+                        If MonthlyPoints.Count > 0 Then PlotChart(ChartMonthly, MonthlyPoints)
+                        If YearlyPoints.Count > 0 Then PlotChart(ChartYearly, YearlyPoints)
+                    Else
+                        MyFunction.ShowError("Failed to read a data because the system has " + response.StatusCode.ToString())
+                    End If
+                End Using
+            Catch ex As Exception
+                Console.WriteLine("Read error: " + ex.Message)
+                MyFunction.ShowError("Failed to read a data!" + vbCrLf + vbCrLf + ex.Message)
+            End Try
         End Using
         SetProgress(-2)
     End Sub
@@ -281,6 +289,7 @@ Public Class FormElectricityConsumption
                     If rowText.Contains(",") Then rowText = """" & rowText & """"
                     CSVString.Append(rowText & ",")
                 Next
+                CSVString.Length -= 1 ' no comma after the last field
                 CSVString.Append(Environment.NewLine)
 
                 ' 0 Mod 500 is 0, so the header and the first row are written at once. After that,
@@ -289,9 +298,10 @@ Public Class FormElectricityConsumption
                     PgBar.Value = x
                     Try
                         SW.Write(CSVString)
-                CSVString.Length -= 1 ' no comma after the last field
                     Catch ex As Exception
                         Console.WriteLine("ERROR: " + ex.Message)
+                        MyFunction.ShowError(ex.Message)
+                        SetProgress(-2)
                         Return
                     End Try
                     CSVString = Nothing
@@ -299,9 +309,8 @@ Public Class FormElectricityConsumption
                     Console.WriteLine("saved {0} rows", x)
                 End If
             Next
+            If LastRow < 0 Then SW.Write(CSVString) ' no rows: the header alone
             SW.Close()
-                        MyFunction.ShowError(ex.Message)
-                        SetProgress(-2)
             SW = Nothing
             CSVString = Nothing
             PgBar.Value = PgBar.Maximum
@@ -309,7 +318,6 @@ Public Class FormElectricityConsumption
             If MyFunction.ShowConfirm("บันทึกไฟล์สำเร็จ: " + SaveFileDialog1.FileName + vbCrLf + vbCrLf + "คุณต้องการเปิดไฟล์หรือไม่?") = MsgBoxResult.Yes Then Process.Start(SaveFileDialog1.FileName)
             PgBar.Value = 0
             SetProgress(-2)
-            If LastRow < 0 Then SW.Write(CSVString) ' no rows: the header alone
         End If
 
     End Sub

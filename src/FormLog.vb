@@ -20,6 +20,7 @@ Public Class FormLog
 
     Dim DStartOA As Double
     Dim DEndOA As Double
+    Dim LoadCnt As Integer = 0 ' reads started; only the last one fills the charts and the table
 
     Private Sub FormDevice_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If IsNothing(MyDevice) Then
@@ -77,8 +78,8 @@ Public Class FormLog
 
         Dim template = "SELECT * FROM {0} WHERE time BETWEEN '{1}' AND '{2}' ORDER BY time ASC"
         Dim SqlQuery As String = String.Format(template, ConvertToDatabaseTableName("log_" & MyDevice.model.name & "_" & MyDevice.device_id), SqlStart, SqlEnd)
-        Dim tr = New Task(Sub() GetDataAsync(SqlQuery))
-        tr.Start()
+        ' The read resumes on the UI thread, where the table and the charts are changed.
+        GetDataAsync(SqlQuery)
 
     End Sub
 
@@ -292,24 +293,24 @@ Public Class FormLog
                     End If
                     CSVInMemory.Append(rowData & ",")
                 Next
-                CSVInMemory.Append(Environment.NewLine)
                 CSVInMemory.Length -= 1 ' no comma after the last field
+                CSVInMemory.Append(Environment.NewLine)
                 If (r = totalRows OrElse r Mod 500 = 0) Then
                     PgBar.Value = r
                     Try
                         fileWriter.Write(CSVInMemory)
                     Catch ex As Exception
                         Console.WriteLine("ERROR: " + ex.Message)
-                        Exit Sub
                         ShowError(ex.Message)
+                        Exit Sub
                     End Try
                     CSVInMemory = Nothing
                     CSVInMemory = New StringBuilder()
                     Console.WriteLine("saved {0} rows", r)
                 End If
             Next
-            fileWriter.Close()
             If totalRows < 0 Then fileWriter.Write(CSVInMemory) ' no rows: the header alone
+            fileWriter.Close()
             fileWriter = Nothing
             CSVInMemory = Nothing
             PgBar.Value = PgBar.Maximum 'Success
@@ -367,53 +368,63 @@ Public Class FormLog
 
 
     Private Async Sub GetDataAsync(sql As String)
+        LoadCnt += 1
+        Dim load = LoadCnt
         Using Client As New HttpClient
             Console.WriteLine("Reading: " & sql)
             Dim values = New List(Of KeyValuePair(Of String, String))()
             values.Add(New KeyValuePair(Of String, String)("sql_message", sql))
             Dim Content = New FormUrlEncodedContent(values)
-            Using Response As HttpResponseMessage = Await Client.PostAsync(Constant.READ_TABLE_URL, Content)
-                Dim Result As String = Await Response.Content.ReadAsStringAsync()
-                Console.WriteLine("StatusCode: {0}", Response.StatusCode)
-                SetProgress(0)
-                If Response.StatusCode = Net.HttpStatusCode.OK Then
-                    Dim Points As JArray
-                    Try
-                        Points = JsonConvert.DeserializeObject(Of JArray)(Result)
-                        Console.WriteLine("Found: {0} points", Points.Count)
-                        If Points.Count > 0 Then
-                            ' Generate Chart data
-                            Dim DPoint = New DataPoint()
-                            For Each LogData In MyDevice.model.log
-                                LogData.points = New List(Of DataPoint)
-                                For Each rec In Points
-                                    DPoint = New DataPoint
-                                    DPoint.SetValueXY(Convert.ToDateTime(rec("time")), Convert.ToDouble(rec(LogData.key)))
-                                    LogData.points.Add(DPoint)
-                                Next rec
-                                LogData.now = DPoint.YValues(0).ToString(GetAxisYFormat(LogData.comm(2)))
-                                AddChartView(LogData)
-                            Next
-                            ' Generate Table
-                            For Each rec In Points
-                                Dim newDataRow = New List(Of Object)()
-                                newDataRow.Add(Convert.ToDateTime(rec("time")))
+            Try
+                Using Response As HttpResponseMessage = Await Client.PostAsync(Constant.READ_TABLE_URL, Content)
+                    Dim Result As String = Await Response.Content.ReadAsStringAsync()
+                    Console.WriteLine("StatusCode: {0}", Response.StatusCode)
+                    If load <> LoadCnt Then Return ' the date or the days changed while this read ran
+                    SetProgress(0)
+                    If Response.StatusCode = Net.HttpStatusCode.OK Then
+                        Dim Points As JArray
+                        Try
+                            Points = JsonConvert.DeserializeObject(Of JArray)(Result)
+                            Console.WriteLine("Found: {0} points", Points.Count)
+                            If Points.Count > 0 Then
+                                ' Generate Chart data
+                                Dim DPoint = New DataPoint()
                                 For Each LogData In MyDevice.model.log
-                                    newDataRow.Add(Convert.ToDouble(rec(LogData.key)))
+                                    LogData.points = New List(Of DataPoint)
+                                    For Each rec In Points
+                                        DPoint = New DataPoint
+                                        DPoint.SetValueXY(Convert.ToDateTime(rec("time")), Convert.ToDouble(rec(LogData.key)))
+                                        LogData.points.Add(DPoint)
+                                    Next rec
+                                    LogData.now = DPoint.YValues(0).ToString(GetAxisYFormat(LogData.comm(2)))
+                                    AddChartView(LogData)
                                 Next
-                                DataT.Rows.Add(newDataRow.ToArray())
-                            Next
-                            Console.WriteLine("Column={0}, Row={1}", DataT.Columns.Count, DataT.Rows.Count)
-                        Else
-                            ShowAlert("Not found data!")
-                        End If
-                    Catch ex As Exception
-                        Console.WriteLine("Read error: " & ex.Message)
-                    End Try
-                Else
-                    ShowError("Failed to read a data log because the system has " & Response.StatusCode.ToString)
-                End If
-            End Using
+                                ' Generate Table
+                                For Each rec In Points
+                                    Dim newDataRow = New List(Of Object)()
+                                    newDataRow.Add(Convert.ToDateTime(rec("time")))
+                                    For Each LogData In MyDevice.model.log
+                                        newDataRow.Add(Convert.ToDouble(rec(LogData.key)))
+                                    Next
+                                    DataT.Rows.Add(newDataRow.ToArray())
+                                Next
+                                Console.WriteLine("Column={0}, Row={1}", DataT.Columns.Count, DataT.Rows.Count)
+                            Else
+                                ShowAlert("Not found data!")
+                            End If
+                        Catch ex As Exception
+                            Console.WriteLine("Read error: " & ex.Message)
+                            ShowError(ex.Message)
+                        End Try
+                    Else
+                        ShowError("Failed to read a data log because the system has " & Response.StatusCode.ToString)
+                    End If
+                End Using
+            Catch ex As Exception
+                Console.WriteLine("Read error: " & ex.Message)
+                SetProgress(0)
+                ShowError("Failed to read a data log!" & vbCrLf & vbCrLf & ex.Message)
+            End Try
         End Using
     End Sub
 

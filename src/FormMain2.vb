@@ -385,63 +385,68 @@ Public Class FormMain2
             Dim sqlParams As New List(Of KeyValuePair(Of String, String))
             sqlParams.Add(New KeyValuePair(Of String, String)("sql_message", sql_cmd))
             Dim content = New FormUrlEncodedContent(sqlParams)
-            Using responseDev As HttpResponseMessage = Await client.PostAsync(Constant.READ_TABLE_URL, content)
-                Console.WriteLine("StatusCode: {0}", responseDev.StatusCode)
-                If responseDev.StatusCode = Net.HttpStatusCode.OK Then
-                    Dim resDev As String = Await responseDev.Content.ReadAsStringAsync()
-                    Console.WriteLine(resDev)
-                    Dim Files As New List(Of String)
-                    Try
-                        Dim dev_list = JsonConvert.DeserializeObject(Of List(Of Device))(resDev)
-                        Devices.AddRange(dev_list)
-                        Dim cFilename = ""
-                        For Each d In Devices
-                            If Not cFilename.Equals(d.filename) Then
-                                cFilename = d.filename
-                                Files.Add(cFilename)
-                            End If
+            Try
+                Using responseDev As HttpResponseMessage = Await client.PostAsync(Constant.READ_TABLE_URL, content)
+                    Console.WriteLine("StatusCode: {0}", responseDev.StatusCode)
+                    If responseDev.StatusCode = Net.HttpStatusCode.OK Then
+                        Dim resDev As String = Await responseDev.Content.ReadAsStringAsync()
+                        Console.WriteLine(resDev)
+                        Dim Files As New List(Of String)
+                        Try
+                            Dim dev_list = JsonConvert.DeserializeObject(Of List(Of Device))(resDev)
+                            Devices.AddRange(dev_list)
+                            Dim cFilename = ""
+                            For Each d In Devices
+                                If Not cFilename.Equals(d.filename) Then
+                                    cFilename = d.filename
+                                    Files.Add(cFilename)
+                                End If
+                            Next
+                            Console.WriteLine($"Found device: {Devices.Count}")
+                        Catch ex As Exception
+                            Console.WriteLine("Get device error: " & ex.Message)
+                        End Try
+                        SetLabelStatus(0, 0)
+
+
+                        Dim cIdx = 0
+                        SetProgress(0)
+                        For Each model In Files
+                            Console.WriteLine("Downloading...{0} ", model)
+                            Using response As HttpResponseMessage = Await client.GetAsync(Constant.MODELS_DIR + "/" + model)
+                                resDev = Await response.Content.ReadAsStringAsync
+                                cIdx += 1
+                                SetProgress(CInt((cIdx * 100) / Files.Count))
+                                Console.WriteLine("StatusCode: {0}", response.StatusCode)
+                                If response.StatusCode = Net.HttpStatusCode.OK Then
+                                    Try
+                                        Dim cfile = JsonConvert.DeserializeObject(Of ModelFile)(resDev)
+                                        If Not IsNothing(cfile.model) Then
+                                            For Each log In cfile.model.log
+                                                log.mColor = MyFunction.RandomCleanColor()
+                                            Next
+                                            Me.Models.Add(cfile.model)
+                                            AddCbModel(cfile.model.name)
+                                            Console.WriteLine("Added: {0}", cfile.model.name)
+                                        End If
+                                    Catch ex As Exception
+                                        Console.WriteLine("Error: {0}", ex.Message)
+                                        MyFunction.ShowError("Json of " + model + " is invalid format!")
+                                    End Try
+                                Else
+                                    MyFunction.ShowError("Failed to read a " + model + " because the system has " + response.StatusCode.ToString)
+                                End If
+
+                            End Using
                         Next
-                        Console.WriteLine($"Found device: {Devices.Count}")
-                    Catch ex As Exception
-                        Console.WriteLine("Get device error: " & ex.Message)
-                    End Try
-                    SetLabelStatus(0, 0)
-
-
-                    Dim cIdx = 0
-                    SetProgress(0)
-                    For Each model In Files
-                        Console.WriteLine("Downloading...{0} ", model)
-                        Using response As HttpResponseMessage = Await client.GetAsync(Constant.MODELS_DIR + "/" + model)
-                            resDev = Await response.Content.ReadAsStringAsync
-                            cIdx += 1
-                            SetProgress(CInt((cIdx * 100) / Files.Count))
-                            Console.WriteLine("StatusCode: {0}", response.StatusCode)
-                            If response.StatusCode = Net.HttpStatusCode.OK Then
-                                Try
-                                    Dim cfile = JsonConvert.DeserializeObject(Of ModelFile)(resDev)
-                                    If Not IsNothing(cfile.model) Then
-                                        For Each log In cfile.model.log
-                                            log.mColor = MyFunction.RandomCleanColor()
-                                        Next
-                                        Me.Models.Add(cfile.model)
-                                        AddCbModel(cfile.model.name)
-                                        Console.WriteLine("Added: {0}", cfile.model.name)
-                                    End If
-                                Catch ex As Exception
-                                    Console.WriteLine("Error: {0}", ex.Message)
-                                    MyFunction.ShowError("Json of " + model + " is invalid format!")
-                                End Try
-                            Else
-                                MyFunction.ShowError("Failed to read a " + model + " because the system has " + response.StatusCode.ToString)
-                            End If
-
-                        End Using
-                    Next
-                Else
-                    MyFunction.ShowError("Failed to get the device list because the system has " + responseDev.StatusCode.ToString)
-                End If
-            End Using
+                    Else
+                        MyFunction.ShowError("Failed to get the device list because the system has " + responseDev.StatusCode.ToString)
+                    End If
+                End Using
+            Catch ex As Exception
+                Console.WriteLine(ex.Message)
+                MyFunction.ShowError("Failed to get the device list!" + vbCrLf + vbCrLf + ex.Message)
+            End Try
         End Using
         Console.WriteLine("End...")
         SetProgress(-2)

@@ -34,6 +34,20 @@ Public Class DataLogTests
     End Sub
 
     <Fact>
+    Public Sub ChangingTheDaysDuringARead_ShowsOnlyTheLastReadsChartsAndRows()
+        Dim log = OpenLog(LoginAs(1), "PM-001")
+        Dim start = Mark()
+        OnUi(Sub()
+                 log.CbDays.SelectedIndex = 1
+                 log.CbDays.SelectedIndex = 0
+             End Sub)
+        WaitFor(Function() LogSince(start).Split({"StatusCode: "}, StringSplitOptions.None).Length = 3, "both reads")
+        WaitLoaded(start)
+        Assert.Equal(8, ChartCards(log).Count)
+        Assert.Equal(TodaysRows("log_pm3p_pm_001"), OnUi(Function() log.DataGridLog.Rows.Count))
+    End Sub
+
+    <Fact>
     Public Sub DataLogLive_AStatusLineAddsAPointAndARow()
         Dim main = LoginAs(1)
         Dim log = OpenLog(main, "PM-001")

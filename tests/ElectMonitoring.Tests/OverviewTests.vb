@@ -87,4 +87,32 @@ Public Class OverviewTests
             field.SetValue(Nothing, hostNet)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub BackendLostAfterTheInternetCheck_EachWindowSaysSoAndStaysOpen()
+        Dim main = LoginAs(1)
+        Dim log = OpenLog(main, "PM-001")
+        Dim fields = {"READ_TABLE_URL", "GET_ELECTRICITY_CONSUMPTION_URL"}.Select(Function(n) GetType(Constant).GetField(n)).ToList()
+        Dim saved = fields.Select(Function(f) f.GetValue(Nothing)).ToList()
+        fields.ForEach(Sub(f) f.SetValue(Nothing, "http://127.0.0.1:9/"))
+        Try
+            Post(Sub() log.BtnKWhUse.PerformClick())
+            WaitFor(Function() MessageSeen("Failed to read a data!"), "consumption read error")
+            WaitFor(Function() Not OpenForm(Of FormElectricityConsumption)().PgBar.Visible, "progress bar hidden")
+            OnUi(Sub() OpenForm(Of FormElectricityConsumption)().Close())
+
+            OnUi(Sub() log.CbDays.SelectedIndex = 1)
+            WaitFor(Function() MessageSeen("Failed to read a data log!"), "data log read error")
+
+            Dim start = Mark()
+            OnUi(Sub() main.ReloadToolStripMenuItem.PerformClick())
+            WaitLog(start, "End...")
+            Assert.True(MessageSeen("Failed to get the device list!"))
+            Assert.True(OnUi(Function() main.Visible AndAlso log.Visible))
+        Finally
+            For i = 0 To fields.Count - 1
+                fields(i).SetValue(Nothing, saved(i))
+            Next
+        End Try
+    End Sub
 End Class
