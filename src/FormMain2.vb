@@ -35,6 +35,7 @@ Public Class FormMain2
     Public Shared USER_ID = 0
     Private RxCnt As Integer = 0
     Private OnlineCnt As Integer = 0
+    Private LoadCnt As Integer = 0 ' reads started; only the last one fills the lists
     Private Sub FormMain2_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
         DeviceViews = New List(Of DeviceView)
@@ -48,8 +49,8 @@ Public Class FormMain2
     End Sub
 
     Private Sub LoadData()
-        Dim task_get As New Task(AddressOf GetDevicesAsync)
-        task_get.Start()
+        ' The read resumes on the UI thread, where the device, model and card lists are used.
+        GetDevicesAsync()
 
     End Sub
 
@@ -363,6 +364,8 @@ Public Class FormMain2
     End Sub
 
     Private Async Sub GetDevicesAsync()
+        LoadCnt += 1
+        Dim load = LoadCnt
         SetLabelStatus(-1, 0)
         SetProgress(-1)
         DeviceViews.Clear()
@@ -390,6 +393,7 @@ Public Class FormMain2
                     Console.WriteLine("StatusCode: {0}", responseDev.StatusCode)
                     If responseDev.StatusCode = Net.HttpStatusCode.OK Then
                         Dim resDev As String = Await responseDev.Content.ReadAsStringAsync()
+                        If load <> LoadCnt Then Return ' a reload started while this read ran
                         Console.WriteLine(resDev)
                         Dim Files As New List(Of String)
                         Try
@@ -415,6 +419,7 @@ Public Class FormMain2
                             Console.WriteLine("Downloading...{0} ", model)
                             Using response As HttpResponseMessage = Await client.GetAsync(Constant.MODELS_DIR + "/" + model)
                                 resDev = Await response.Content.ReadAsStringAsync
+                                If load <> LoadCnt Then Return
                                 cIdx += 1
                                 SetProgress(CInt((cIdx * 100) / Files.Count))
                                 Console.WriteLine("StatusCode: {0}", response.StatusCode)

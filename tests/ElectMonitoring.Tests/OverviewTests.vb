@@ -52,6 +52,16 @@ Public Class OverviewTests
             WaitFor(Function() Cards(main).Count = 3, "a third PM3P card")
             Assert.StartsWith("Total=3: ", OnUi(Function() main.LabelStatus.Text))
             Assert.Equal({"PM3P", "HT2"}, OnUi(Function() main.ToolStripCbModel.Items.Cast(Of String)().ToArray()))
+
+            start = Mark()
+            OnUi(Sub()
+                     main.ReloadToolStripMenuItem.PerformClick()
+                     main.ReloadToolStripMenuItem.PerformClick()
+                 End Sub)
+            WaitLog(start, "End...")
+            Threading.Thread.Sleep(1000)
+            Assert.Equal({"PM3P", "HT2"}, OnUi(Function() main.ToolStripCbModel.Items.Cast(Of String)().ToArray()))
+            Assert.Equal(3, OnUi(Function() Cards(main).Count))
         Finally
             Query("DELETE FROM user_device WHERE id = 9")
         End Try
