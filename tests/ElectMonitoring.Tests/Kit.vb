@@ -50,16 +50,21 @@ Public Module Kit
     ''' <summary>Starts the login window with no remembered user, waits for its subscription and
     ''' gives the topic it printed.</summary>
     Public Function ShowLogin(Optional ByRef topic As String = Nothing) As FormLogin
-        Settings.user_id = 0
         Dim start = Mark()
-        Dim login = OnUi(Function()
-                             Dim f As New FormLogin()
-                             f.Show()
-                             Return f
-                         End Function)
+        Dim login = OpenLogin()
         WaitLog(start, "MQTT0 is subscribed.")
         topic = PrintedTopic(start)
         Return login
+    End Function
+
+    ''' <summary>Starts the login window with no remembered user.</summary>
+    Public Function OpenLogin() As FormLogin
+        Settings.user_id = 0
+        Return OnUi(Function()
+                        Dim f As New FormLogin()
+                        f.Show()
+                        Return f
+                    End Function)
     End Function
 
     ''' <summary>The login topic printed after the mark.</summary>

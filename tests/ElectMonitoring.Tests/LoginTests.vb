@@ -51,12 +51,7 @@ Public Class LoginTests
     Public Sub LoginWithoutBroker_ShowsTheErrorAndRefreshTriesAgain()
         StopBroker()
         Try
-            Settings.user_id = 0
-            Dim login = OnUi(Function()
-                                 Dim f As New FormLogin()
-                                 f.Show()
-                                 Return f
-                             End Function)
+            Dim login = OpenLogin()
             WaitFor(Function() login.GbError.Visible AndAlso login.LabelError.Text = "MQTT connection error!", "connection error")
             Assert.True(MessageSeen("Failed to connect MQTT server!"))
             Assert.False(OnUi(Function() login.PicQR.Visible))
@@ -100,12 +95,7 @@ Public Class LoginTests
         listener.Start()
         Try
             Call New Thread(Sub() RefusingBroker(listener)) With {.IsBackground = True}.Start()
-            Settings.user_id = 0
-            Dim login = OnUi(Function()
-                                 Dim f As New FormLogin()
-                                 f.Show()
-                                 Return f
-                             End Function)
+            Dim login = OpenLogin()
             WaitFor(Function() login.GbError.Visible, "subscribe error")
             Assert.StartsWith("MQTT subscribe error!", OnUi(Function() login.LabelError.Text))
             Dim start = Mark()
