@@ -42,7 +42,7 @@ Public Class FormLogin
         state = 1
         If IsNothing(MQTT) OrElse Not MQTT.IsConnected Then
             Console.WriteLine("Connecting MQTT0 server...")
-            Connect(MQTT_ID, Constant.MQTT_HOST, "", "")
+            Connect(MQTT_ID, Constant.MQTT_HOST, Constant.MQTT_USERNAME, Constant.MQTT_PASSWORD)
         Else
             Subscribe()
         End If
@@ -66,7 +66,7 @@ Public Class FormLogin
         MQTT.UseConnectedHandler(AddressOf MQTT_OnConnected)
 
         Dim options As MqttClientOptionsBuilder = New MqttClientOptionsBuilder()
-        options.WithClientId(id).WithTcpServer(Server, 1883)
+        options.WithClientId(id).WithTcpServer(Server, Constant.MQTT_PORT)
         If Not String.IsNullOrEmpty(User) Then options.WithCredentials(User, Password)
 
         MQTT.ConnectAsync(options.Build(), CancellationToken.None).ConfigureAwait(False)

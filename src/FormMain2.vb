@@ -159,7 +159,7 @@ Public Class FormMain2
     Private Sub RunMQTT()
         If IsNothing(MQTT) OrElse (Not MQTT.IsConnected) Then
             Console.WriteLine("Connecting MQTT server...")
-            Connect(Constant.MQTT_ID, Constant.MQTT_HOST, "", "")
+            Connect(Constant.MQTT_ID, Constant.MQTT_HOST, Constant.MQTT_USERNAME, Constant.MQTT_PASSWORD)
         Else
             SubscribeStatus()
         End If
@@ -193,7 +193,7 @@ Public Class FormMain2
         MQTT.UseConnectedHandler(AddressOf MQTT_OnConnected)
 
         Dim options As MQTTnet.Client.Options.MqttClientOptionsBuilder = New MQTTnet.Client.Options.MqttClientOptionsBuilder
-        options.WithClientId(id).WithTcpServer(Server, 1883)
+        options.WithClientId(id).WithTcpServer(Server, Constant.MQTT_PORT)
         If Not String.IsNullOrEmpty(User) Then options.WithCredentials(User, Password)
         MQTT.ConnectAsync(options.Build(), Threading.CancellationToken.None).ConfigureAwait(False)
     End Sub
