@@ -237,7 +237,7 @@ Public Class FormElectricityConsumption
     End Sub
 
     Private Function SuggestFilename(g As String) As String
-        Return g + "_kWh_Use_" + MyDevice.device_id + "_" + DateTime.Now.ToString("yyyy-MM-dd")
+        Return g + "_kWh_Use_" + MyDevice.device_id + "_" + DateTime.Now.ToString(Constant.DATE_FORMAT)
     End Function
 
     Private Sub DailyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DailyToolStripMenuItem.Click

@@ -64,9 +64,9 @@ Public Class FormLog
         Dim Culture = New CultureInfo("en-US") ' for DateTime
 
         Dim TimeStart As DateTime = Convert.ToDateTime(DateTimePickerStart.Value, Culture).Date
-        Dim SqlStart = TimeStart.ToString("yyyy-MM-dd", Culture) & " 00:00:00"
+        Dim SqlStart = TimeStart.ToString(Constant.DATE_FORMAT, Culture) & " 00:00:00"
         Dim TimeEnd As DateTime = TimeStart.AddDays(CbDays.SelectedIndex + 1)
-        Dim SqlEnd = TimeEnd.ToString("yyyy-MM-dd", Culture) & " 00:00:00"
+        Dim SqlEnd = TimeEnd.ToString(Constant.DATE_FORMAT, Culture) & " 00:00:00"
         DStartOA = TimeStart.ToOADate
         DEndOA = TimeEnd.ToOADate
         Console.WriteLine("Time range: {0} to {1}", DStartOA, DEndOA)
@@ -208,7 +208,7 @@ Public Class FormLog
 
     Private Function GetDateString(d As Date) As String
         Dim ThaiCalendar = New CultureInfo("en-US")
-        Return d.ToString("yyyy-MM-dd", ThaiCalendar)
+        Return d.ToString(Constant.DATE_FORMAT, ThaiCalendar)
     End Function
 
     Private Sub BtnExport_Click(sender As Object, e As EventArgs) Handles BtnExport.Click
@@ -220,7 +220,7 @@ Public Class FormLog
         If e.Column.DataPropertyName.Equals("time") Then
             If Not e.Column.Width = 150 Then
                 e.Column.Width = 150
-                e.Column.DefaultCellStyle.Format = "yyyy-MM-dd HH:mm:ss"
+                e.Column.DefaultCellStyle.Format = Constant.DATETIME_FORMAT
             End If
         End If
     End Sub
@@ -354,9 +354,9 @@ Public Class FormLog
         Dim Fname = "Log_" & MyDevice.device_id & "_"
         Dim Culture = New CultureInfo("en-US") ' for DateTime
         Dim TimeStart As DateTime = Convert.ToDateTime(DateTimePickerStart.Value, Culture)
-        Dim SqlStart = TimeStart.ToString("yyyy-MM-dd", Culture)
+        Dim SqlStart = TimeStart.ToString(Constant.DATE_FORMAT, Culture)
         Dim TimeEnd As DateTime = TimeStart.AddDays(CbDays.SelectedIndex + 1)
-        Dim SqlEnd = TimeEnd.ToString("yyyy-MM-dd", Culture)
+        Dim SqlEnd = TimeEnd.ToString(Constant.DATE_FORMAT, Culture)
         Fname = Fname & SqlStart & " to " & SqlEnd
         Return Fname
     End Function

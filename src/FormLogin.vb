@@ -49,11 +49,11 @@ Public Class FormLogin
     End Sub
 
     Private Sub CloseMQTT()
-        Console.WriteLine("Closing MQTT0 server...{0}", Date.Now.ToString("HH:mm:ss"))
+        Console.WriteLine("Closing MQTT0 server...{0}", Date.Now.ToString(Constant.TIME_FORMAT))
 
         If Not IsNothing(MQTT) AndAlso MQTT.IsConnected Then MQTT.DisconnectAsync()
 
-        Console.WriteLine("MQTT0 closed...{0}", Date.Now.ToString("HH:mm:ss"))
+        Console.WriteLine("MQTT0 closed...{0}", Date.Now.ToString(Constant.TIME_FORMAT))
 
     End Sub
 

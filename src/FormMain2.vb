@@ -166,11 +166,11 @@ Public Class FormMain2
     End Sub
 
     Private Sub CloseMQTT()
-        Console.WriteLine("Closing MQTT server...{0}", DateTime.Now.ToString("HH:mm:ss"))
+        Console.WriteLine("Closing MQTT server...{0}", DateTime.Now.ToString(Constant.TIME_FORMAT))
         If (Not IsNothing(MQTT)) AndAlso MQTT.IsConnected Then
             MQTT.DisconnectAsync()
         End If
-        Console.WriteLine("MQTT closed...{0}", DateTime.Now.ToString("HH:mm:ss"))
+        Console.WriteLine("MQTT closed...{0}", DateTime.Now.ToString(Constant.TIME_FORMAT))
     End Sub
 
     Private Sub SubscribeStatus()
