@@ -63,7 +63,7 @@ Public Class FormLog
 
         Dim Culture = New CultureInfo("en-US") ' for DateTime
 
-        Dim TimeStart As DateTime = Convert.ToDateTime(DateTimePickerStart.Value, Culture).Date
+        Dim TimeStart As DateTime = DateTimePickerStart.Value.Date
         Dim SqlStart = TimeStart.ToString(Constant.DATE_FORMAT, Culture) & " 00:00:00"
         Dim TimeEnd As DateTime = TimeStart.AddDays(CbDays.SelectedIndex + 1)
         Dim SqlEnd = TimeEnd.ToString(Constant.DATE_FORMAT, Culture) & " 00:00:00"
@@ -353,7 +353,7 @@ Public Class FormLog
     Private Function SuggestFilename() As String
         Dim Fname = "Log_" & MyDevice.device_id & "_"
         Dim Culture = New CultureInfo("en-US") ' for DateTime
-        Dim TimeStart As DateTime = Convert.ToDateTime(DateTimePickerStart.Value, Culture)
+        Dim TimeStart As DateTime = DateTimePickerStart.Value
         Dim SqlStart = TimeStart.ToString(Constant.DATE_FORMAT, Culture)
         Dim TimeEnd As DateTime = TimeStart.AddDays(CbDays.SelectedIndex + 1)
         Dim SqlEnd = TimeEnd.ToString(Constant.DATE_FORMAT, Culture)

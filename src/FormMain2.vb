@@ -59,7 +59,7 @@ Public Class FormMain2
             Dim i As New InvokeWithInterger(AddressOf SetProgress)
             Me.Invoke(i, New Object() {pg})
         Else
-            PgBar.Visible = If(pg = -2, False, True)
+            PgBar.Visible = (pg <> -2)
             If pg < 0 Then
                 PgBar.Style = ProgressBarStyle.Marquee
                 PgBar.MarqueeAnimationSpeed = 5
@@ -102,16 +102,14 @@ Public Class FormMain2
             Dim i As New InvokeWithString(AddressOf AddCbModel)
             Me.Invoke(i, New Object() {txt})
         Else
-            Dim ctl = CType(MenuStripMain.Items(1), ToolStripComboBox)
-
             If IsNothing(txt) Then
-                ctl.Items.Clear()
+                ToolStripCbModel.Items.Clear()
             ElseIf txt Is "" Then
                 If Models.Count > 0 Then
-                    ctl.SelectedIndex = 0
+                    ToolStripCbModel.SelectedIndex = 0
                 End If
             Else
-                ctl.Items.Add(txt)
+                ToolStripCbModel.Items.Add(txt)
             End If
         End If
     End Sub
