@@ -296,8 +296,7 @@ Public Class FormMain2
             Next
             If IsNothing(dev) Then Return
             For Each v In LogViews
-                Dim logView = "LV_" + dev_id
-                If v.Name.Equals(logView) Then
+                If v.Name.Equals("LV_" + dev_id) Then
                     v.Focus()
                     Return
                 End If
@@ -338,7 +337,6 @@ Public Class FormMain2
             Console.WriteLine("FlowLayLog_SizeChanged...")
             DevViewW = MyFunction.CalculateWidthOfItemInParent(FlowLayMain.Width, 2 * FlowLayMain.Padding.All, CW_DEFAULT, CW_MARGIN)
             If (Not IsNothing(DeviceViews)) AndAlso (DeviceViews.Count > 0) Then
-                Dim al = FlowLayMain.Width - 2 * FlowLayMain.Padding.All - 20
                 For Each v In DeviceViews
                     v.View.Width = DevViewW
                 Next
