@@ -255,8 +255,8 @@ Public Class FormElectricityConsumption
     Private Delegate Sub InvokeWithPoints(ByRef chart As Chart, ByVal value As List(Of DataPoint))
     Private Sub PlotChart(ByRef chart As Chart, value As List(Of DataPoint))
         If chart.InvokeRequired Then
-            Dim updateText As New InvokeWithPoints(AddressOf PlotChart)
-            Me.Invoke(updateText, chart, value)
+            Dim d As New InvokeWithPoints(AddressOf PlotChart)
+            Me.Invoke(d, chart, value)
         Else
             For Each p In value
                 chart.Width *= 2
@@ -328,8 +328,8 @@ Public Class FormElectricityConsumption
     ''' </summary>
     Private Sub SetProgress(pg As Int32)
         If Me.InvokeRequired Then
-            Dim updateText As New InvokeWithInterger(AddressOf SetProgress)
-            Me.Invoke(updateText, pg)
+            Dim d As New InvokeWithInterger(AddressOf SetProgress)
+            Me.Invoke(d, pg)
         Else
             PgBar.Visible = (pg <> -2)
             If pg < 0 Then

@@ -207,8 +207,8 @@ Public Class FormLog
 
 
     Private Function GetDateString(d As Date) As String
-        Dim ThaiCalendar = New CultureInfo("en-US")
-        Return d.ToString(Constant.DATE_FORMAT, ThaiCalendar)
+        Dim Culture = New CultureInfo("en-US")
+        Return d.ToString(Constant.DATE_FORMAT, Culture)
     End Function
 
     Private Sub BtnExport_Click(sender As Object, e As EventArgs) Handles BtnExport.Click
